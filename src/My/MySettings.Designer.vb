@@ -32,4 +32,14 @@ Namespace My
             End Get
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.WindowsApplication72.My.MySettings
+            Get
+                Return Global.WindowsApplication72.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
