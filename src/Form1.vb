@@ -69,6 +69,7 @@ Public Class Form1
         Dim pn As New Pen(Color.FromArgb(clr1, clr2, clr3))
 
         g1.DrawLine(pn, px, py, p2x, p2y)
+        pn.Dispose()
 
 
         PictureBox1.Image = bmp1
